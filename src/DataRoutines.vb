@@ -268,7 +268,7 @@ Partial Module DataRoutines
                      ",'" & quoteSql(thisReading.RDate) & _
                      "','" & quoteSql(strOperator) & "','N','" & strToday & "')"
             Else
-                strSql = "Update Reading set B0Reading = " & strB0 & ", B180Reading = " & strB180 & ", Temperature = " & thisReading.Temp & "where SiteCode = '" & _
+                strSql = "Update Reading set B0Reading = " & strB0 & ", B180Reading = " & strB180 & ", Temperature = " & thisReading.Temp & " where SiteCode = '" & _
                 quoteSql(strSiteCode) & "' and ProbeNo = " & cProbe & " and TiltplateNo = '" & quoteSql(thisReading.Tiltplate) & "' and ReadingNo = " & thisReading.SeqNo & " and ReadingDate = '" & quoteSql(thisReading.RDate) & "'"
             End If
             Try

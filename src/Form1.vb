@@ -81,10 +81,6 @@ Public Class Form1
         setupSetupForm()
     End Sub
 
-    Private Sub MenuModeCal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        setupCalForm()
-    End Sub
-
     Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
         If radUser.Checked = True Then
             setupUserForm()

@@ -121,12 +121,6 @@ Public Class FormSet1
 
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-        setupCalForm()
-
-    End Sub
-
     ' send synch
     Private Sub mnuRegFob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegFob.Click
 

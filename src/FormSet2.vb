@@ -211,11 +211,6 @@ Partial Public Class FormSet2
     End Sub
 
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-        setupCalForm()
-    End Sub
-
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
 
         setupUserForm()

@@ -114,6 +114,7 @@ Public Class FormUse1
                 BC5 = getFromHiLoMed(ibuffer2, 97)
 
                 dCal = New Date(ibuffer2(111) + 2000, ibuffer2(110), ibuffer2(109))
+                dtCalDate = dCal
 
                 ' Calibration older than 365 days only warns; readings may still start.
                 If DateDiff(DateInterval.Day, dCal, Now()) > 365 Then

@@ -150,9 +150,9 @@ Partial Public Class FormUse2
             End If
             ' Timer counts seconds since midnight. This loop holds the UI thread for 2.5 s with
             ' the reading shown before any message box appears.
-            Start = Timer
+            Start = DateAndTime.Timer
             Finish = Start + 2.50
-            Do While Timer < Finish
+            Do While DateAndTime.Timer < Finish
             Loop
 
             processReading()

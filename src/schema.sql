@@ -1,0 +1,5 @@
+create table Site (SiteCode nvarchar(20) primary key, SiteName nvarchar(60), Operator nvarchar(20), Tiltplates smallint);
+create table Tiltplate (SiteCode nvarchar(20), TiltplateNo nvarchar(20), A0Dir nvarchar(20), Operator nvarchar(20), Type nchar(1), ReadOK nchar(1), CurrentDir smallint, Axes smallint, primary key (SiteCode, TiltplateNo));
+create table Reading (SiteCode nvarchar(20), ProbeNo int, TiltplateNo nvarchar(20), ReadingNo smallint, A0Reading numeric, A180Reading numeric, B0Reading numeric, B180Reading numeric, Temperature smallint, ReadingDate nvarchar(20), Operator nvarchar(20), Downloaded nchar(1), RealDate datetime);
+create table ReadingBackup (SiteCode nvarchar(20), ProbeNo int, TiltplateNo nvarchar(20), ReadingNo smallint, A0Reading numeric, A180Reading numeric, B0Reading numeric, B180Reading numeric, Temperature smallint, ReadingDate nvarchar(20), Operator nvarchar(20), RealDate datetime);
+create table Calibration (ProbeNo int, A0 numeric, B0 numeric, Aplus30 numeric, Bplus30 numeric, Aminus30 numeric, Bminus30 numeric, Units nchar(1), CalDate datetime, Operator nvarchar(20));
