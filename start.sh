@@ -4,7 +4,7 @@
 # file that TILTPORT_PROBE names (stubs/probe.txt unless set).
 set -e
 cd "$(dirname "$0")"
-dotnet build src -nologo -v q
+dotnet build src -nologo -v q -clp:ErrorsOnly
 mkdir -p "/Storage Card"
 [ -f "/Storage Card/DB_Tiltport.sdf" ] || sqlite3 "/Storage Card/DB_Tiltport.sdf" < src/schema.sql
 export MONO_IOMAP=all TILTPORT_PROBE="${TILTPORT_PROBE:-$PWD/stubs/probe.txt}"
