@@ -59,7 +59,7 @@ Public Class ScreenTests
 
         frmUse2.btnRead.PerformClick()
         Assert.True(screen.pumpUntil(Function() screen.Texts.Count = 1))
-        Assert.StartsWith("A0 reading saved.", screen.Texts(0))
+        Assert.StartsWith("A0 reading taken.", screen.Texts(0))
         screen.setProbe(31130, 30802)
         frmUse2.btnRead.PerformClick()
         Assert.True(screen.pumpUntil(Function() screen.Texts.Count = 2))
