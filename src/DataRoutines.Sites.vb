@@ -86,13 +86,16 @@ Partial Module DataRoutines
     ''' begun by writeHeader, then one line for each reading.
     ''' </summary>
     Friend Sub writeDataFile(ByVal strSite As String, ByVal drReadings As SqlCeDataReader)
+        Dim strHole, strDate As String
         Dim dtReading As Date
         lastHole = ""
         While drReadings.Read
-            dtReading = Date.Parse(drReadings.Item(3).ToString)
-            If drReadings.Item(9).ToString <> lastHole OrElse dtReading <> lastDate Then
-                writeHeader(strSite, New Tiltplate(strSiteCode, drReadings.Item(9).ToString), drReadings.Item(0), drReadings.Item(3).ToString, drReadings.Item(4).ToString)
-                lastHole = drReadings.Item(9).ToString
+            strHole = drReadings.Item(9).ToString
+            strDate = drReadings.Item(3).ToString
+            dtReading = Date.Parse(strDate)
+            If strHole <> lastHole OrElse dtReading <> lastDate Then
+                writeHeader(strSite, New Tiltplate(strSiteCode, strHole), drReadings.Item(0), strDate, drReadings.Item(4).ToString)
+                lastHole = strHole
                 lastDate = dtReading
             End If
             aFile.WriteLine(String.Format(CultureInfo.InvariantCulture, "{0} , {1:dd/MM/yyyy} , {1:HH:mm:ss} , {2} , {3} , {4} , {5}", lastHole, dtReading, drReadings.Item(5), drReadings.Item(6), drReadings.Item(7), drReadings.Item(8)))
