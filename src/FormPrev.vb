@@ -54,7 +54,7 @@ Public Class FormPrev
 
     End Sub
 
-    Private Sub FormPrev_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
+    Private Sub FormPrev_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus, MyBase.Load
         txtHole.Text = FormUse2.strCurrentHole
     End Sub
 

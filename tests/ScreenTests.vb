@@ -92,6 +92,7 @@ Public Class ScreenTests
         Dim prev As New FormPrev
         prev.Show()
         Assert.Equal({"0.0     1.250  -1.200   0.500  -0.450 " & Today.AddDays(-1).ToString("dd/MM/yy")}, prev.ListBox1.Items.Cast(Of String))
+        Assert.Equal("TP1", prev.txtHole.Text)
 
         FormUse2.strCurrentHole = "TP2"
         prev = New FormPrev
