@@ -73,14 +73,15 @@ Partial Module DataRoutines
     End Function
 
     ''' <summary>
-    ''' A SqlCeException is only shown by its native error number and not rethrown, so callers carry
-    ''' on with objCmd unconnected.
+    ''' A SqlCeException is only shown by its native error number and not rethrown; the result
+    ''' tells whether objCmd is connected.
     ''' </summary>
     Friend Function connOpen() As Boolean
         Try
             objConn = New SqlCeConnection("Data Source = " & getStorageDeviceName() & "\DB_Tiltport.sdf")
             objConn.Open()
             objCmd.Connection = objConn
+            Return True
         Catch eSql As SqlCeException
             ' Error on Database
             MessageBox.Show(eSql.NativeError.ToString)
@@ -220,7 +221,7 @@ Partial Module DataRoutines
             End If
             commExec(strBHoleSql)
             Return True
-        Catch eSql As SqlCeException
+        Catch eSql As Exception
             MessageBox.Show(eSql.Message)
             Return False
         End Try
@@ -300,10 +301,10 @@ Partial Module DataRoutines
         quoteSql(strSiteCode) & "', " & cProbe & _
              ",'" & quoteSql(thisReading.Tiltplate) & _
              "'," & thisReading.SeqNo & _
-             "," & thisReading.A0Reading & _
-             "," & thisReading.A180Reading & _
-             "," & thisReading.B0Reading & _
-             "," & thisReading.B180Reading & _
+             "," & thisReading.A0Reading.ToString(cultureUS) & _
+             "," & thisReading.A180Reading.ToString(cultureUS) & _
+             "," & thisReading.B0Reading.ToString(cultureUS) & _
+             "," & thisReading.B180Reading.ToString(cultureUS) & _
              "," & thisReading.Temp & _
              ",'" & quoteSql(thisReading.RDate) & _
              "','" & quoteSql(strOperator) & "','" & strToday & "')"
@@ -380,9 +381,9 @@ Partial Module DataRoutines
         End Try
         ' CreateDirectory does nothing if the folder already exists.
         Directory.CreateDirectory("\" & getStorageDeviceName() & "\CSV Files")
-        ' The file name is the site code, then the plate counter, then rDate as yyyyMMddhhmm.
+        ' The file name is the site code, then the plate counter, then rDate as yyyyMMddHHmm.
         ' rDate must parse as a date.
-        aFile = New StreamWriter("\" & getStorageDeviceName() & "\CSV Files\" & strSiteCode & iHoleFileNo.ToString & Date.Parse(rDate).ToString("yyyyMMddhhmm") & ".csv")
+        aFile = New StreamWriter("\" & getStorageDeviceName() & "\CSV Files\" & strSiteCode & iHoleFileNo.ToString & Date.Parse(rDate).ToString("yyyyMMddHHmm") & ".csv")
         aFile.WriteLine("Units = degrees")
         aFile.WriteLine("Site code = " & strSiteCode)
         aFile.WriteLine("Site = " & strSite)

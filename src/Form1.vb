@@ -54,13 +54,11 @@ Public Class Form1
         '  Open database connection.
         '############################################
 
-        connOpen()
-
-
-        ' The mode radio buttons are enabled only after connOpen returns, so an exception there
-        ' leaves these lines unrun.
-        radUser.Enabled = True
-        radSetup.Enabled = True
+        ' The mode radio buttons are enabled only when connOpen opens the database.
+        If connOpen() Then
+            radUser.Enabled = True
+            radSetup.Enabled = True
+        End If
 
     End Sub
 

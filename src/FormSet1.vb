@@ -79,17 +79,17 @@ Public Class FormSet1
     Private Function fieldsOK() As Boolean
 
         Dim tmp As Boolean
+        Dim shtPlates As Short
 
         tmp = True
         If radNew.Checked Then
-            ' The plate text must convert to Short, and zero counts as missing. VB Or evaluates
-            ' every operand, so the conversion runs even when an earlier field is empty.
-            If txtSiteCode.Text = "" Or txtSiteName.Text = "" Or CType(txtTiltPlates.Text, Short) = 0 Then
+            ' The plate text must be a Short, and zero, empty or letters count as missing.
+            If txtSiteCode.Text = "" Or txtSiteName.Text = "" Or Not Short.TryParse(txtTiltPlates.Text, shtPlates) OrElse shtPlates = 0 Then
                 tmp = False
             End If
         ElseIf radChange.Checked Then
             ' site code always present in change mode..so no need to check it
-            If txtSiteName.Text = "" Or CType(txtTiltPlates.Text, Short) = 0 Then
+            If txtSiteName.Text = "" Or Not Short.TryParse(txtTiltPlates.Text, shtPlates) OrElse shtPlates = 0 Then
                 tmp = False
             End If
         Else
@@ -131,6 +131,7 @@ Public Class FormSet1
 
         commSend("S" & vbCr)
 
+        RemoveHandler sPort.DataReceived, AddressOf Me.commHandler
         AddHandler sPort.DataReceived, AddressOf Me.commHandler
 
         EnableWait()
@@ -210,15 +211,16 @@ Public Class FormSet1
 
         ' set site code
         strSiteCode = cmbSite.SelectedValue.ToString
-        ' Enables Read again after btnRead_Click disabled it.
+        ' Enables Read again after btnRead_Click disabled it; Save waits for the new site to be read.
         btnRead.Enabled = True
+        btnSetSave.Enabled = False
 
     End Sub
 
     ''' <summary>
-    ''' This handles both radios, so it also runs for the one being unchecked. Setting
-    ''' radNew.Checked to False on a refused prompt re-enters here with neither radio checked, and
-    ''' the Else branch shows radNew again.
+    ''' This handles both radios, so it also runs for the one being unchecked. Checking radChange
+    ''' again on a refused prompt re-enters here, and the Else branch keeps the combo as it is, with
+    ''' the site that was read.
     ''' </summary>
     Private Sub radNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radNew.CheckedChanged, radChange.CheckedChanged
 
@@ -229,7 +231,7 @@ Public Class FormSet1
             If blnSiteRead Then
                 ' The default answer is No, so a stray tap keeps the site that was read.
                 If MessageBox.Show(resMgr.GetString("Newsite"), "", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
-                    radNew.Checked = False
+                    radChange.Checked = True
                     Exit Sub
                 End If
             End If
@@ -255,7 +257,7 @@ Public Class FormSet1
         Else
 
             ' setup site selection
-            If radChange.Checked AndAlso buildSiteList(cmbSite) Then
+            If radChange.Checked AndAlso (cmbSite.Visible OrElse buildSiteList(cmbSite)) Then
                 ' at least one site so can allow options.
                 radNew.Checked = False
                 ' radNew stays visible so the user can still switch to creating a site.

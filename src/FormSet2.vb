@@ -53,15 +53,15 @@ Partial Public Class FormSet2
         blnLoading = True
 
         blnLoading = False
+        clearScreen()
         ' If the site already has the expected number of plates, the form opens straight into
-        ' amend mode.
+        ' amend mode on the first plate.
         If intHolesSetUp >= intTiltplates Then
             NeworAmend = "A"
             myBeep()
             MessageBox.Show(resMgr.GetString("Holesdone"))
             enterAmendMode()
         End If
-        clearScreen()
     End Sub
 
 
@@ -109,9 +109,8 @@ Partial Public Class FormSet2
                             btnAmend.Enabled = True
                             Panel1.Visible = False
                         End If
-
+                        clearScreen()
                     End If
-                    clearScreen()
                 Else
                     MessageBox.Show("Error on save")
                 End If
@@ -132,7 +131,7 @@ Partial Public Class FormSet2
     End Sub
 
     Private Sub getHole()
-        objTiltplate = New Tiltplate(strSiteCode, cmbTiltplate.SelectedValue.ToString)
+        objTiltplate = New Tiltplate(strSiteCode, CStr(cmbTiltplate.SelectedValue))
         If objTiltplate.read Then
             With objTiltplate
 
@@ -196,6 +195,7 @@ Partial Public Class FormSet2
         txtTiltplate.Visible = False
         cmbTiltplate.Visible = True
         btnAmend.Enabled = False
+        getHole()
     End Sub
 
     Private Sub enterAmendMode()
@@ -203,9 +203,10 @@ Partial Public Class FormSet2
         txtTiltplate.Visible = False
         cmbTiltplate.Visible = True
         blnAllDone = True
-        ' Setting the index after the combo is made visible lets SelectedIndexChanged call getHole
-        ' and load the first plate; the reverse order would skip that read.
+        ' The filled combo already stands on the first plate, so setting the index raises no
+        ' SelectedIndexChanged, and getHole loads that plate here.
         cmbTiltplate.SelectedIndex = 0
+        getHole()
         MenuItem5.Enabled = True
 
     End Sub
@@ -226,12 +227,13 @@ Partial Public Class FormSet2
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         ' After a delete the form always goes back to new-entry mode.
-        If cmbTiltplate.SelectedValue.ToString <> "" Then
+        If CStr(cmbTiltplate.SelectedValue) <> "" Then
             deleteTiltplate(cmbTiltplate.SelectedValue.ToString)
+            intHolesSetUp -= 1
             MessageBox.Show(resMgr.GetString("Deleted"))
+            cmbTiltplate.Visible = False
             popTiltplateCombo(cmbTiltplate)
             blnAllDone = False
-            cmbTiltplate.Visible = False
             txtTiltplate.Visible = True
             NeworAmend = "N"
             btnAmend.Enabled = True

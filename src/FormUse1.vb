@@ -65,9 +65,13 @@ Public Class FormUse1
         'temperature of probe are picked up and displayed on from
         'the main screeen for the user.
 
-        Dim ibuffer2(255) As Byte
+        Static ibuffer2(255) As Byte
+        Static iReceived As Integer
 
-        sPort.Read(ibuffer2, 0, 255)
+        iReceived += sPort.Read(ibuffer2, iReceived, 255 - iReceived)
+        ' A calibration record may come in pieces; it is read once all 112 bytes are in.
+        If Chr(ibuffer2(0)) = "C" AndAlso iReceived < 112 Then Exit Sub
+        iReceived = 0
         If Not ibuffer2 Is Nothing Then
             Dim cmp As Char = Chr(ibuffer2(0))
             Dim dCal As Date
@@ -139,7 +143,7 @@ Public Class FormUse1
     End Sub
     Private Sub guiUpdate(ByVal sender As Object, ByVal e As EventArgs)
         Me.MenuItem4.Enabled = True
-        Me.MenuItem5.Enabled = True
+        Me.MenuItem8.Enabled = True
 
         Me.Label3.Text = cProbe.ToString
 
@@ -163,11 +167,15 @@ Public Class FormUse1
         Dim u As Short
         Dim uByte As UnicodeEncoding = New UnicodeEncoding()
         Dim strTmp As String
+        Static strBatch As String = ""
         iTimes += 1
 
         ' The handler is detached while this batch is parsed, then attached again for the next
-        ' batch.
-        strTmp = sPort.ReadExisting
+        ' batch. A batch may come in pieces; it is parsed once all 256 characters are in.
+        strBatch &= sPort.ReadExisting
+        If strBatch.Length < 16 * BYTES_IN_PACKET Then Exit Sub
+        strTmp = strBatch
+        strBatch = ""
         DisableWait()
         RemoveHandler sPort.DataReceived, New SerialDataReceivedEventHandler(AddressOf Me.bulkLoadHandler)
 
@@ -180,7 +188,7 @@ Public Class FormUse1
             ' completion is shown.
             If Not (Chr(ibuffer(0)) = "R") And Not (Chr(ibuffer(0)) = "E") Then
                 f.Close()
-                lbComplete.Visible = True
+                lbComplete.Invoke(New EventHandler(AddressOf showComplete))
                 Exit Sub
             Else
                 iAmax = convToMM(getWordFromString2(ibuffer, 1))
@@ -196,6 +204,9 @@ Public Class FormUse1
         AddHandler sPort.DataReceived, New System.IO.Ports.SerialDataReceivedEventHandler(AddressOf Me.bulkLoadHandler)
         EnableWait()
 
+    End Sub
+    Private Sub showComplete(ByVal sender As Object, ByVal e As EventArgs)
+        lbComplete.Visible = True
     End Sub
     Private Sub cmbSite_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSite.SelectedIndexChanged
 

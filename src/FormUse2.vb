@@ -95,14 +95,19 @@ Partial Public Class FormUse2
     End Sub
 
     Private Sub showReading(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim bReading(255) As Byte ' Holds the string of data received from the tiltmeter.
+        Static bReading(255) As Byte ' Holds the string of data received from the tiltmeter.
+        Static iReceived As Integer ' How much of it has come so far.
 
         Try
             ' Read the string from the communications port.
-            sPort.Read(bReading, 0, 255)
+            iReceived += sPort.Read(bReading, iReceived, 255 - iReceived)
         Catch ex As Exception
+            Exit Sub
         End Try
         If bReading Is Nothing Then Exit Sub
+        ' An "R" frame may come in pieces; it is handled once its battery byte, 13, is in.
+        If Chr(bReading(0)) = "R" AndAlso iReceived < 14 Then Exit Sub
+        iReceived = 0
 
         MenuItem5.Enabled = True
         MenuItem6.Enabled = True
@@ -149,10 +154,10 @@ Partial Public Class FormUse2
                 txtB.Text = dblReading.ToString("##0.000º")
             End If
             ' Timer counts seconds since midnight. This loop holds the UI thread for 2.5 s with
-            ' the reading shown before any message box appears.
+            ' the reading shown before any message box appears, and ends if midnight passes.
             Start = DateAndTime.Timer
             Finish = Start + 2.50
-            Do While DateAndTime.Timer < Finish
+            Do While DateAndTime.Timer < Finish AndAlso DateAndTime.Timer >= Start
             Loop
 
             processReading()
@@ -265,8 +270,9 @@ Partial Public Class FormUse2
         updateDetails()
         txtA.Text = ""
         txtB.Text = ""
-        ' Every call adds one more subscription, and showReading removes one per 'R' frame, so
-        ' attach and detach must stay paired.
+        ' Any earlier subscription goes first, so that each frame is handled once; showReading
+        ' removes it per 'R' frame.
+        RemoveHandler sPort.DataReceived, AddressOf commReadingsHandler
         AddHandler sPort.DataReceived, AddressOf commReadingsHandler
         EnableWait()
     End Sub

@@ -65,16 +65,20 @@ Namespace Global.System.IO.Ports
         End Function
 
         ''' <summary>
-        ''' The reply arrives a moment later, and DataReceived is raised on another thread.
+        ''' The reply arrives a moment later, in pieces of four bytes as the line delivers it, and
+        ''' DataReceived is raised on another thread for each piece.
         ''' </summary>
         Private Sub reply(ByVal delay As Integer, ByVal bytes() As Byte)
             Dim worker As New Thread(Sub()
                                          Thread.Sleep(delay)
-                                         If Not myOpen Then Return
-                                         SyncLock myInput
-                                             myInput.AddRange(bytes)
-                                         End SyncLock
-                                         RaiseEvent DataReceived(Me, Nothing)
+                                         For iPos As Integer = 0 To bytes.Length - 1 Step 4
+                                             If Not myOpen Then Return
+                                             SyncLock myInput
+                                                 myInput.AddRange(New ArraySegment(Of Byte)(bytes, iPos, Math.Min(4, bytes.Length - iPos)))
+                                             End SyncLock
+                                             RaiseEvent DataReceived(Me, Nothing)
+                                             Thread.Sleep(5)
+                                         Next
                                      End Sub)
             worker.IsBackground = True
             worker.Start()

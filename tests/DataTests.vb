@@ -37,6 +37,9 @@ Public Class DataTests
     Public Sub TiltplateIsAddedAmendedAndDeleted()
         Assert.True(saveTiltplate("TP1", "North", strProbeType, 1, "N"))
         Assert.True(saveTiltplate("TP1", "East", strProbeType, 2, "A"))
+        Using screen As New Screens
+            Assert.False(saveTiltplate("TP1", "West", strProbeType, 1, "N"))
+        End Using
         Dim plate As New Tiltplate("S1", "TP1")
         Assert.True(plate.read())
         Assert.Equal("East", plate.A0Dir)
@@ -59,6 +62,25 @@ Public Class DataTests
         Assert.Equal({1.25D, -1.2D, 0.5D, -0.45D}, {dr.GetDecimal(0), dr.GetDecimal(1), dr.GetDecimal(2), dr.GetDecimal(3)})
         Assert.False(dr.Read())
         dr.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Where the device writes 1,25 for 1.25, a reading and its backup are still stored.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadingAndItsBackupAreStoredUnderADecimalCommaCulture()
+        Dim r As New Reading With {.Tiltplate = "TP1", .SeqNo = 1, .RDate = "2026-12-01 10:00:00", .A0Reading = 1.25, .A180Reading = -1.2}
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using screen As New Screens
+                saveReading(r, 180)
+                backupReading(r, 180)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(1L, StorageCard.scalar("select count(*) from Reading r, ReadingBackup b where r.A0Reading = 1.25 and b.A0Reading = 1.25 and b.A180Reading = -1.2"))
     End Sub
 
     <Fact>

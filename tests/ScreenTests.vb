@@ -51,11 +51,15 @@ Public Class ScreenTests
     ''' </summary>
     <Fact>
     Public Sub ReadingsOfAOneAxisPlateAreSavedAndThePlateMarkedRead()
+        saveTiltplate("TP0", "North", strProbeType, 1, "N")
         saveTiltplate("TP1", "North", strProbeType, 1, "N")
         setBHoleStatus("N", "TP1", 0)
         setupUserForm()
         Assert.True(screen.pumpUntil(Function() frmUse1.btnBegin.Enabled))
         frmUse1.btnBegin.PerformClick()
+        frmUse2.cmbTiltplate.SelectedIndex = 1
+        Dim handlers As [Delegate] = sPort.GetType.GetField("DataReceivedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(sPort)
+        Assert.Single(handlers.GetInvocationList())
 
         frmUse2.btnRead.PerformClick()
         Assert.True(screen.pumpUntil(Function() screen.Texts.Count = 1))
@@ -71,7 +75,86 @@ Public Class ScreenTests
         dr.Read()
         Assert.Equal({1.65D, -1.65D, 0D, 0D}, {dr.GetDecimal(0), dr.GetDecimal(1), dr.GetDecimal(2), dr.GetDecimal(3)}.Select(Function(d) Math.Round(d, 3)))
         dr.Close()
-        Assert.Equal("Y", StorageCard.scalar("select ReadOK from Tiltplate").ToString)
+        Assert.Equal("Y", StorageCard.scalar("select ReadOK from Tiltplate where TiltplateNo = 'TP1'").ToString)
+    End Sub
+
+    ''' <summary>
+    ''' A new site needs its plate count, and an amended site is always the one that was read.
+    ''' </summary>
+    <Fact>
+    Public Sub SiteScreenSavesAFilledInSiteAndAmendsOnlyTheSiteThatWasRead()
+        strSiteCode = "S0"
+        strSiteName = "Alpha"
+        saveSite("N")
+        setupSetupForm()
+        frmSetup1.radNew.Checked = True
+        frmSetup1.txtSiteCode.Text = "S2"
+        frmSetup1.txtSiteName.Text = "Quarry"
+        frmSetup1.txtTiltPlates.Text = ""
+        frmSetup1.btnSetSave.PerformClick()
+        Assert.Equal({"Please fill in every field."}, screen.Texts)
+
+        setupSetupForm()
+        frmSetup1.radChange.Checked = True
+        frmSetup1.cmbSite.SelectedValue = "S1"
+        frmSetup1.btnRead.PerformClick()
+        screen.Answer = DialogResult.No
+        frmSetup1.radNew.Checked = True
+        Assert.True(frmSetup1.radChange.Checked)
+        frmSetup1.txtSiteName.Text = "South bank"
+        frmSetup1.btnSetSave.PerformClick()
+        Assert.Equal("South bank", StorageCard.scalar("select SiteName from Site where SiteCode = 'S1'"))
+        frmSetup1.cmbSite.SelectedValue = "S0"
+        frmSetup1.btnSetSave.PerformClick()
+        Assert.Equal("Alpha", StorageCard.scalar("select SiteName from Site where SiteCode = 'S0'"))
+    End Sub
+
+    ''' <summary>
+    ''' A site of three plates: each new plate counts, Amend loads the chosen plate, a delete gives
+    ''' its place back, and after the last plate the screen shows the first.
+    ''' </summary>
+    <Fact>
+    Public Sub PlateScreenCountsAmendsAndDeletesPlatesUntilTheSiteHasThemAll()
+        intTiltplates = 3
+        setupSetupForm()
+        frmSetup2.Show()
+        Dim add = Sub(strPlate As String)
+                      frmSetup2.txtTiltplate.Text = strPlate
+                      frmSetup2.txtA0Dir.Text = "North"
+                      frmSetup2.btnSave.PerformClick()
+                  End Sub
+        add("TP1")
+        add("TP2")
+        frmSetup2.btnAmend.PerformClick()
+        frmSetup2.txtA0Dir.Text = "East"
+        frmSetup2.btnSave.PerformClick()
+        Dim plate As New Tiltplate("S1", "TP1")
+        plate.read()
+        Assert.Equal("East", plate.A0Dir)
+
+        frmSetup2.btnAmend.PerformClick()
+        frmSetup2.cmbTiltplate.SelectedValue = "TP2"
+        frmSetup2.btnDelete.PerformClick()
+        add("TP3")
+        Assert.Equal("Tiltplate saved.", screen.Texts.Last)
+        add("TP4")
+        Assert.Equal("All the tiltplates of this site are set up.", screen.Texts.Last)
+        Assert.Equal({"TP1", "East"}, {frmSetup2.cmbTiltplate.SelectedValue, frmSetup2.txtA0Dir.Text})
+    End Sub
+
+    <Fact>
+    Public Sub PlateScreenOfASiteWithAllItsPlatesShowsTheFirstAndDeletesTheLast()
+        intTiltplates = 1
+        saveTiltplate("TP1", "North", strProbeType, 2, "N")
+        setupSetupForm()
+        frmSetup2.Show()
+        Assert.Equal({"North", "2"}, {frmSetup2.txtA0Dir.Text, frmSetup2.nudAxes2.Text})
+        frmSetup2.btnDelete.PerformClick()
+        Assert.Equal(0S, countTiltplates("S1"))
+        frmSetup2.btnDelete.PerformClick()
+        frmSetup2.btnAmend.PerformClick()
+        Assert.Equal("This tiltplate is not set up.", screen.Texts.Last)
+        Assert.True(frmSetup2.txtTiltplate.Visible)
     End Sub
 
     <Fact>
