@@ -48,6 +48,7 @@ Public Class ScreenTests
     ''' <summary>
     ''' A one-axis plate: the A0 reading, then, with the probe turned round, the A180 reading.
     ''' 34406 and 34734 are 0.2499 V and 0.3000 V, whose mean at 6 degrees a volt is 1.650.
+    ''' The plate is chosen after the screen opens on TP0, and the port still has one handler.
     ''' </summary>
     <Fact>
     Public Sub ReadingsOfAOneAxisPlateAreSavedAndThePlateMarkedRead()
