@@ -5,7 +5,7 @@ Imports System.Data.SqlServerCe
 Public Class FormPrev
 
     Friend Shared strBorehole
-    Friend iA0, iA180, iB0, iB180 As Double
+    Friend dblA0, dblA180, dblB0, dblB180 As Double
     Dim drR As SqlCeDataReader
     Public dblTop, dblInt As Double
 
@@ -36,13 +36,13 @@ Public Class FormPrev
         s = 0
         Do While drR.Read
             ' Columns 2 to 5 of getLastReadingSet hold A0, A180, B0 and B180, and column 8 RealDate.
-            iA0 = drR.GetDecimal(2)
-            iA180 = drR.GetDecimal(3)
-            iB0 = drR.GetDecimal(4)
-            iB180 = drR.GetDecimal(5)
+            dblA0 = drR.GetDecimal(2)
+            dblA180 = drR.GetDecimal(3)
+            dblB0 = drR.GetDecimal(4)
+            dblB180 = drR.GetDecimal(5)
             dateRdg = drR.GetDateTime(8)
             ' Depth is dblTop plus s intervals. A tiltplate has no depth, so both stay 0.
-            ListBox1.Items.Add(String.Format(strLine, iA0, iA180, iB0, iB180, dateRdg.ToString("dd/MM/yy"), dblTop + (s * dblInt)))
+            ListBox1.Items.Add(String.Format(strLine, dblA0, dblA180, dblB0, dblB180, dateRdg.ToString("dd/MM/yy"), dblTop + (s * dblInt)))
             s = s + 1
             ' After the row with ReadingNo 1, the next row restarts at dblTop.
             If drR("ReadingNo") = 1 Then s = 0

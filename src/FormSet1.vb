@@ -12,7 +12,7 @@ Public Class FormSet1
     ''' </summary>
     Dim blnSiteRead As Boolean = False
 
-    Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSet1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' With no control box, the form is left only through the menu items that call shutDown or
         ' startAgain.

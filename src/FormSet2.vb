@@ -30,7 +30,7 @@ Partial Public Class FormSet2
         frmUse1.Show()
     End Sub
 
-    Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSet2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim rtnCols As ArrayList = New ArrayList
 
         ' With no control box, the user can leave this screen only through the menu items.
@@ -254,7 +254,7 @@ Partial Public Class FormSet2
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudAxes2.TextChanged
+    Private Sub nudAxes2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudAxes2.TextChanged
 
     End Sub
 End Class

@@ -17,7 +17,7 @@ Public Class FormUse1
     Public Sub New()
         InitializeComponent()
     End Sub
-    Private Sub Form5_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormUse1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ControlBox = False
         Me.MinimizeBox = False
 

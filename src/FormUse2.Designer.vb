@@ -11,7 +11,7 @@ Partial Public Class FormUse2
     Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents mnuMode6 As System.Windows.Forms.MainMenu
+    Friend WithEvents mnuMode As System.Windows.Forms.MainMenu
     Public Shared WithEvents txtReady As System.Windows.Forms.TextBox
     Friend WithEvents radA0 As System.Windows.Forms.RadioButton
     Friend WithEvents radA180 As System.Windows.Forms.RadioButton
@@ -34,7 +34,7 @@ Partial Public Class FormUse2
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormUse2))
-        Me.mnuMode6 = New System.Windows.Forms.MainMenu
+        Me.mnuMode = New System.Windows.Forms.MainMenu
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.MenuItem5 = New System.Windows.Forms.MenuItem
         Me.MenuItem6 = New System.Windows.Forms.MenuItem
@@ -57,10 +57,10 @@ Partial Public Class FormUse2
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.SuspendLayout()
         '
-        'mnuMode6
+        'mnuMode
         '
-        Me.mnuMode6.MenuItems.Add(Me.MenuItem1)
-        Me.mnuMode6.MenuItems.Add(Me.MenuItem5)
+        Me.mnuMode.MenuItems.Add(Me.MenuItem1)
+        Me.mnuMode.MenuItems.Add(Me.MenuItem5)
         '
         'MenuItem1
         '
@@ -181,7 +181,7 @@ Partial Public Class FormUse2
         Me.Controls.Add(Me.txtReading)
         Me.Controls.Add(Me.radA0)
         Me.Controls.Add(Me.radA180)
-        Me.Menu = Me.mnuMode6
+        Me.Menu = Me.mnuMode
         Me.Name = "FormUse2"
         Me.ResumeLayout(False)
 

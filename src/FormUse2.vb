@@ -60,7 +60,7 @@ Partial Public Class FormUse2
     Friend sngBattery As Single
 
 #Region "Starting and Ending of Sites/Holes"
-    Private Sub Form6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormUse2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ControlBox = False
         Me.MinimizeBox = False
 
