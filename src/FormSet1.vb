@@ -280,58 +280,13 @@ Public Class FormSet1
 
     End Sub
 
-    Private Sub mnuDeleteSite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-        ' NB dangerous option
-
-        ' delete site
-        If strSiteName = "" Then
-            MessageBox.Show(resMgr.GetString("Nosite"))
-            Exit Sub
-        End If
-        If MessageBox.Show(resMgr.GetString("Delsure1") & resMgr.GetString("Delsure2"), "", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            deleteSite()
-
-            ' race over usual option.....and clear all again
-            txtTiltPlates.Text = ""
-            txtOp.Text = ""
-            txtSiteCode.Text = ""
-            txtSiteName.Text = ""
-            ' rebuild combo box
-            If buildSiteList(cmbSite) Then
-                ' sites still there...just refresh site code
-                strSiteCode = cmbSite.SelectedValue.ToString
-                btnRead.Enabled = True
-            Else
-                ' no more sites
-                ' all blanks....and possible only valid option is create new site
-                ' that is it all fields are visible and for new or amend data entry
-                ' but with possible only option as create as amendmode only valid if
-                ' one site is present.....so deleting all provides that as only remaining site is new
-                ' so only option is new
-                ' reset site fields
-                cmbSite.Visible = False
-                btnRead.Visible = False
-                txtTiltPlates.Text = "0"
-                txtOp.Text = ""
-                txtSiteName.Text = ""
-                radNew.Visible = True
-                radChange.Visible = False
-                radChange.Checked = False
-                labNewSite.Visible = False
-                labChangeSite.Visible = False
-
-            End If
-        End If
-
-
-    End Sub
-
     Private Sub Label1_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.ParentChanged
 
     End Sub
 
-    Private Sub mnuDeleteSite_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteSite.Click
+    Private Sub mnuDeleteSite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteSite.Click
+
+        ' NB dangerous option
 
         ' delete site
         If strSiteName = "" Then
