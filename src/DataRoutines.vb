@@ -1,6 +1,6 @@
 Imports System.Data.SqlServerCe
 Imports System.IO
-Imports system.globalization
+Imports System.Globalization
 
 Partial Module DataRoutines
     ''' <summary>
@@ -207,8 +207,6 @@ Partial Module DataRoutines
     End Function
 
     Friend Function saveTiltplate(ByVal T_no As String, ByVal strA0Dir As String, ByVal strType As String, ByVal Axes As Int16, ByVal NorA As Char) As Boolean
-        Dim decBHole As Decimal
-
         Dim strBHoleSql As String
 
         Try

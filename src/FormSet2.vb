@@ -24,15 +24,12 @@ Partial Public Class FormSet2
     Private strLastHole As String
     Private blnAllDone As Boolean = False
     Private chUnits As Char
-    Private blnLoading As Boolean = True
 
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         frmUse1.Show()
     End Sub
 
     Private Sub FormSet2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim rtnCols As ArrayList = New ArrayList
-
         ' With no control box, the user can leave this screen only through the menu items.
         ControlBox = False
         MinimizeBox = False
@@ -50,9 +47,6 @@ Partial Public Class FormSet2
             MessageBox.Show(ex.Message)
         End Try
 
-        blnLoading = True
-
-        blnLoading = False
         clearScreen()
         ' If the site already has the expected number of plates, the form opens straight into
         ' amend mode on the first plate.

@@ -83,11 +83,10 @@ Public Class FormUse1
                 ' Record layout: sample count at 1, twenty-four 4-byte coefficients from 5 to 97,
                 ' probe number at 101, units at 105, operator at 106-108, and day, month and
                 ' two-digit year at 109-111.
-                Dim s As Double = get4BytesFromInput(ibuffer2, 1)
-                intSamples = Int(s)
+                intSamples = get4BytesFromInput(ibuffer2, 1)
                 strOperator = Chr(ibuffer2(106)) & Chr(ibuffer2(107)) & Chr(ibuffer2(108))
                 cUnits = Chr(ibuffer2(105))
-                cProbe = Int((get4BytesFromInput(ibuffer2, 101)))
+                cProbe = get4BytesFromInput(ibuffer2, 101)
 
                 AP0 = getFromHiLoMed(ibuffer2, 5)
                 AP1 = getFromHiLoMed(ibuffer2, 9)

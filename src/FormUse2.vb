@@ -120,9 +120,7 @@ Partial Public Class FormUse2
             txtA.Text = ""
             txtB.Text = ""
 
-            Dim aScaled As Double = 0
-            Dim bScaled As Double = 0
-            Dim aScal, bScal, Avg, aRawReading, aCross, bRawReading, bCross As Double
+            Dim Avg, aRawReading, bRawReading As Double
 
             ' The plate cannot be changed once a reading arrives. disableRead enables the list
             ' again when the plate is finished.
@@ -136,9 +134,6 @@ Partial Public Class FormUse2
             sngBattery = ((bReading(13) + 5) / 5.12)
             If sngBattery > 13 Then sngBattery = 13
             If sngBattery < 11.2 Then sngBattery = 11.2
-
-            aScal = applyPolynomial(aScaled)
-            bScal = applyPolynomial(bScaled)
 
             Avg = average(aRawReading, bRawReading)
 
@@ -169,7 +164,6 @@ Partial Public Class FormUse2
         Dim i As Short
         Dim bReading As New Reading 'Use blank Reading object (in procedure) to pick up what is in the index from the collection.
                                     ' Then make alterations if necessary.
-        Dim s As String
         If radA180.Checked = True Then ' Then this would have to be an A180 Reading
             ' The 180 pass must follow a 0 pass that put an entry at this same index, or there is
             ' nothing to fetch.
@@ -342,12 +336,12 @@ Partial Public Class FormUse2
     End Sub
 #Region "Functions to manipulate values eg averaging..."
     Private Function average(ByVal iHigh As Short, ByVal iLow As Short) As Double
-        average = CType(((CType(iHigh, Short) + CType(iLow, Short)) / 2).ToString, Double)
+        average = (iHigh + iLow) / 2
     End Function
 
     Private Function average(ByVal iHigh As Double, ByVal iLow As Double) As Double
         ' Overload the method to deal with doubles and shorts.....
-        average = (CType(iHigh, Double) + CType(iLow, Double)) / 2
+        average = (iHigh + iLow) / 2
     End Function
 
     Private Function dummyCrossAxis(ByVal aVolts As Double) As Double
