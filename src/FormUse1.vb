@@ -164,7 +164,7 @@ Public Class FormUse1
         Dim ibuffer() As Byte
         Const BYTES_IN_PACKET As Short = 16
         Dim u As Short
-        Dim uByte As UnicodeEncoding = New UnicodeEncoding()
+        Dim uByte As Encoding = sPort.Encoding
         Dim strTmp As String
         Static strBatch As String = ""
         iTimes += 1
@@ -235,7 +235,7 @@ Public Class FormUse1
 
     End Sub
 
-    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
 
 
         iTimes = 0
@@ -245,6 +245,8 @@ Public Class FormUse1
         Me.f = New StreamWriter("\" & getStorageDeviceName() & "\BulkRead" & strSiteCode & Today.ToString("yyyyMMdd") & ".csv")
 
 
+        ' Latin-1 gives one character per byte, so the handler gets the probe's bytes back.
+        sPort.Encoding = Encoding.GetEncoding(28591)
         Try
             AddHandler sPort.DataReceived, New SerialDataReceivedEventHandler(AddressOf Me.bulkLoadHandler)
         Catch ex As Exception

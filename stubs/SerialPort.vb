@@ -1,7 +1,7 @@
 ' Stand-in for the tiltmeter probe on the handheld's serial port: a System.IO.Ports.SerialPort,
 ' compiled into the program in place of the framework's, whose probe answers the commands "C"
-' (calibration record), "D" (one reading) and "S" (fob synch) from the text file that the setting
-' TILTPORT_PROBE names, read again at each command.
+' (calibration record), "D" (one reading), "F" (the readings in its memory) and "S" (fob synch) from
+' the text file that the setting TILTPORT_PROBE names, read again at each command.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -13,6 +13,7 @@ Namespace Global.System.IO.Ports
         Private ReadOnly myInput As New List(Of Byte)
         Private myOpen As Boolean
         Public Event DataReceived As SerialDataReceivedEventHandler
+        Public Property Encoding As Text.Encoding = Text.Encoding.ASCII
 
         Public Sub New(ByVal portName As String, ByVal baudRate As Integer)
         End Sub
@@ -39,6 +40,8 @@ Namespace Global.System.IO.Ports
                         reply(100, calibrationRecord(readProbe()))
                     Case "D"
                         reply(100, readingFrame(readProbe()))
+                    Case "F"
+                        reply(100, memoryDump(readProbe()))
                     Case "S"
                         ' The fob starts registering, then is registered a few seconds later.
                         reply(500, New Byte() {Asc("S")})
@@ -58,7 +61,7 @@ Namespace Global.System.IO.Ports
 
         Public Function ReadExisting() As String
             SyncLock myInput
-                Dim strText As String = Text.Encoding.ASCII.GetString(myInput.ToArray())
+                Dim strText As String = Encoding.GetString(myInput.ToArray())
                 myInput.Clear()
                 Return strText
             End SyncLock
@@ -132,6 +135,28 @@ Namespace Global.System.IO.Ports
             putHighFirst(frame, 3, BitConverter.GetBytes(CUShort(probe("BCount"))))
             frame(13) = CByte(probe("Battery"))
             Return frame
+        End Function
+
+        ''' <summary>
+        ''' Batches of 256 bytes, each a block with the number of records held at 0-1 and then
+        ''' fifteen records: "R" and the A max, A min, B max and B min counts at 1, 3, 5 and 7. The
+        ''' records are "Memory = Amax Amin Bmax Bmin, ..."; a block of zeros follows the last.
+        ''' </summary>
+        Private Function memoryDump(ByVal probe As Dictionary(Of String, String)) As Byte()
+            Dim records() As String = If(probe.ContainsKey("Memory"), probe("Memory"), "").Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim dump((records.Length \ 15 + 1) * 256 - 1) As Byte
+            For iBatch As Integer = 0 To records.Length \ 15
+                putHighFirst(dump, iBatch * 256, BitConverter.GetBytes(CUShort(records.Length)))
+            Next
+            For iRecord As Integer = 0 To records.Length - 1
+                Dim iPos As Integer = (iRecord \ 15) * 256 + (iRecord Mod 15 + 1) * 16
+                Dim counts() As String = records(iRecord).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                dump(iPos) = Asc("R")
+                For iCount As Integer = 0 To 3
+                    putHighFirst(dump, iPos + 1 + iCount * 2, BitConverter.GetBytes(CUShort(counts(iCount))))
+                Next
+            Next
+            Return dump
         End Function
 
         Private Shared Sub putHighFirst(ByVal target() As Byte, ByVal index As Integer, ByVal bytes() As Byte)

@@ -93,13 +93,13 @@ Friend Class Screens
 
     ''' <summary>
     ''' The probe's file, as the probe stand-in reads it, with a calibration of ten days ago whose
-    ''' A polynomial is 6 degrees a volt.
+    ''' A polynomial is 6 degrees a volt, and the records of its memory.
     ''' </summary>
-    Friend Sub setProbe(ByVal iACount As Integer, ByVal iBCount As Integer)
+    Friend Sub setProbe(ByVal iACount As Integer, ByVal iBCount As Integer, Optional ByVal strMemory As String = "")
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "tiltport-probe.txt")
         File.WriteAllLines(strFile, {"ProbeNo = 2071", "Operator = JDB", "Units = D", "CalDate = " & Today.AddDays(-10).ToString("yyyy-MM-dd"), "Samples = 50",
                                      "AP = 0 6 0 0 0 0", "AC = 0 0 0 0 0 0", "BP = 0 6 0 0 0 0", "BC = 0 0 0 0 0 0",
-                                     "ACount = " & iACount, "BCount = " & iBCount, "Battery = 60"})
+                                     "ACount = " & iACount, "BCount = " & iBCount, "Battery = 60", "Memory = " & strMemory})
         Environment.SetEnvironmentVariable("TILTPORT_PROBE", strFile)
     End Sub
 

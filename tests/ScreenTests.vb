@@ -80,6 +80,32 @@ Public Class ScreenTests
     End Sub
 
     ''' <summary>
+    ''' Bulk read writes a line a record of the probe's memory, the counts above 127 a byte read as
+    ''' sent; a second dump that day, of more records than one batch holds, replaces the file.
+    ''' </summary>
+    <Fact>
+    Public Sub BulkReadWritesTheProbesMemoryToTheSitesFileOfTheDay()
+        Dim strFile As String = "/Storage Card/BulkReadS1" & Today.ToString("yyyyMMdd") & ".csv"
+        Dim kept() As Byte = If(File.Exists(strFile), File.ReadAllBytes(strFile), Nothing)
+        Try
+            screen.setProbe(34406, 34734, "32868 32668 32768 32768, 33768 31768 32769 32767, 32768 32768 65535 0")
+            setupUserForm()
+            Assert.True(screen.pumpUntil(Function() frmUse1.btnBegin.Enabled))
+            frmUse1.MenuItem8.PerformClick()
+            Assert.True(screen.pumpUntil(Function() frmUse1.lbComplete.Visible))
+            Assert.Equal({"100,-100,0,0", "1000,-1000,1,-1", "0,0,32767,-32768"}, File.ReadAllLines(strFile))
+
+            screen.setProbe(34406, 34734, String.Join(",", Enumerable.Repeat("32868 32668 32768 32768", 16)))
+            frmUse1.MenuItem8.PerformClick()
+            Assert.False(frmUse1.lbComplete.Visible)
+            Assert.True(screen.pumpUntil(Function() frmUse1.lbComplete.Visible))
+            Assert.Equal(Enumerable.Repeat("100,-100,0,0", 16), File.ReadAllLines(strFile))
+        Finally
+            If kept Is Nothing Then File.Delete(strFile) Else File.WriteAllBytes(strFile, kept)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A new site needs its plate count, and an amended site is always the one that was read.
     ''' </summary>
     <Fact>
